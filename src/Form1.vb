@@ -78,13 +78,13 @@ Public Class Form1
         ' skin.inf names a folder under "skins" beside the executable, and its whole text is used
         ' as the folder name. On first run the file is created with "default".
         If Not My.Computer.FileSystem.FileExists(appdata + "\skin.inf") Then
-            skinpath = My.Application.Info.DirectoryPath + "\skins\default"
+            skinpath = My.Application.Info.DirectoryPath + "/skins/default"
             My.Computer.FileSystem.WriteAllText(appdata + "\skin.inf", "default", False)
         Else
-            skinpath = My.Application.Info.DirectoryPath + "\skins\" + My.Computer.FileSystem.ReadAllText(appdata + "\skin.inf")
+            skinpath = My.Application.Info.DirectoryPath + "/skins/" + My.Computer.FileSystem.ReadAllText(appdata + "\skin.inf")
         End If
         Dim alphaimage As Image
-        alphaimage = CreateAlphaImage(Image.FromFile(skinpath + "\background.png"))
+        alphaimage = CreateAlphaImage(Image.FromFile(skinpath + "/background.png"))
         Image.IsAlphaPixelFormat(Drawing.Imaging.PixelFormat.Alpha)
         ' Captures the screen strip the form will cover, before the form is first shown. The strip
         ' is flush left and rests on the bottom of the working area, which excludes the taskbar.
@@ -98,7 +98,7 @@ Public Class Form1
         PictureBox1.Image = ICapture.ScreenRectangle(myrect)
         PictureBox1.Image.Save(appdata + "\form.jpg")
         '========================================================= Background ======
-        background = Image.FromFile(skinpath + "\background.png")
+        background = Image.FromFile(skinpath + "/background.png")
         If My.Computer.FileSystem.FileExists(skinpath + "\txtcolor.inf") Then
             ' txtcolor.inf holds one decimal ARGB integer for the right-column captions, and CInt
             ' throws if it is not numeric. When the file is absent, 0 is used.
@@ -107,8 +107,8 @@ Public Class Form1
             starter.txtcolor = 0
         End If
         ' The first three characters of the System folder are the drive root. For example,
-        ' "C:\Windows\system32" gives "C:\".
-        sysdrive = Environment.GetFolderPath(Environment.SpecialFolder.System).Substring(0, 3)
+        ' "C:\Windows\system32" gives "C:\", and an empty System folder gives "".
+        sysdrive = Strings.Left(Environment.GetFolderPath(Environment.SpecialFolder.System), 3)
         uipath = sysdrive + "Documents and settings\All users\Application Data\Microsoft\User Account Pictures\" + Environment.UserName + ".bmp"
         userimage = GetUserImage()
         gamepath = GetGamePath()
@@ -154,7 +154,7 @@ Public Class Form1
         Try
             Return Image.FromFile(uipath)
         Catch ex As Exception
-            Return Image.FromFile(skinpath + "\usertitle.bmp")
+            Return Image.FromFile(skinpath + "/usertitle.bmp")
         End Try
     End Function
     Private Function GetVideosPath()
@@ -172,10 +172,11 @@ Public Class Form1
             Dim gamesname As String = reg.GetValue("SM_GamesName")
             Dim gamespath As String
             gamespath = My.Computer.FileSystem.SpecialDirectories.AllUsersApplicationData
-            ' IndexOf finds the first "\", so Substring keeps only the drive letter and colon. For
-            ' example, "C:\ProgramData" gives index 2 and "C:". The SM_GamesName value names the
-            ' games folder under the All Users Start Menu path built here.
-            Dim index As Integer = gamespath.IndexOf("\")
+            ' IndexOf finds the first directory separator, so Substring keeps only the drive letter
+            ' and colon. For example, "C:\ProgramData" gives index 2 and "C:"; a path that starts
+            ' with the separator or has none gives "". The SM_GamesName value names the games
+            ' folder under the All Users Start Menu path built here.
+            Dim index As Integer = Math.Max(gamespath.IndexOf(Path.DirectorySeparatorChar), 0)
             gamespath = My.Computer.FileSystem.SpecialDirectories.AllUsersApplicationData.Substring(0, index) + "\Documents and Settings\All Users\Start Menu\Programs\" + gamesname
             Return gamespath
 
@@ -198,7 +199,7 @@ Public Class Form1
         '=============================================================== Start Button and System Buttons ==============
         If username_mo = False And docs_mo = False And pic_mo = False And music_mo = False And games_mo = False And computer_mo = False And network_mo = False And ctrlpanel_mo = False And printers_mo = False And help_mo = False And run_mo = False Then
             e.Graphics.DrawImage(userimage, 288, 12, 56, 56)
-            e.Graphics.DrawImage(Image.FromFile(skinpath + "\userframe.png"), 284, 8, 64, 64)
+            e.Graphics.DrawImage(Image.FromFile(skinpath + "/userframe.png"), 284, 8, 64, 64)
         End If
         If username_mo = True Then
             DoPaintUserName(e)
@@ -255,7 +256,7 @@ Public Class Form1
         If mailhover = True Then
             DoPaintMail(e)
         End If
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\startsearch.png"), 227, 465, 18, 18)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/startsearch.png"), 227, 465, 18, 18)
         ' search True means the box shows the placeholder, and only startsearch.png appears. While
         ' a query is active, the stop glyph is drawn over it, using the hover version when the
         ' pointer is on it.
@@ -321,27 +322,27 @@ Public Class Form1
 
         Select Case sh
             Case 0
-                e.Graphics.DrawImage(Image.FromFile(skinpath + "\shutdown_def.png"), 252, 463, 54, 24)
+                e.Graphics.DrawImage(Image.FromFile(skinpath + "/shutdown_def.png"), 252, 463, 54, 24)
             Case 1
-                e.Graphics.DrawImage(Image.FromFile(skinpath + "\shutdown_hover.png"), 252, 463, 54, 24)
+                e.Graphics.DrawImage(Image.FromFile(skinpath + "/shutdown_hover.png"), 252, 463, 54, 24)
             Case 2
-                e.Graphics.DrawImage(Image.FromFile(skinpath + "\shutdown_press.png"), 252, 463, 54, 24)
+                e.Graphics.DrawImage(Image.FromFile(skinpath + "/shutdown_press.png"), 252, 463, 54, 24)
         End Select
         Select Case lock
             Case 0
-                e.Graphics.DrawImage(Image.FromFile(skinpath + "\lockdef.png"), 306, 463, 53, 24)
+                e.Graphics.DrawImage(Image.FromFile(skinpath + "/lockdef.png"), 306, 463, 53, 24)
             Case 1
-                e.Graphics.DrawImage(Image.FromFile(skinpath + "\lockhov.png"), 306, 463, 53, 24)
+                e.Graphics.DrawImage(Image.FromFile(skinpath + "/lockhov.png"), 306, 463, 53, 24)
             Case 2
-                e.Graphics.DrawImage(Image.FromFile(skinpath + "\lockpress.png"), 306, 463, 53, 24)
+                e.Graphics.DrawImage(Image.FromFile(skinpath + "/lockpress.png"), 306, 463, 53, 24)
         End Select
         Select Case arrow
             Case 0
-                e.Graphics.DrawImage(Image.FromFile(skinpath + "\arrow_def.png"), 359, 463, 24, 24)
+                e.Graphics.DrawImage(Image.FromFile(skinpath + "/arrow_def.png"), 359, 463, 24, 24)
             Case 1
-                e.Graphics.DrawImage(Image.FromFile(skinpath + "\arrow_hov.png"), 359, 463, 24, 24)
+                e.Graphics.DrawImage(Image.FromFile(skinpath + "/arrow_hov.png"), 359, 463, 24, 24)
             Case 2
-                e.Graphics.DrawImage(Image.FromFile(skinpath + "\arrow_press.png"), 359, 463, 24, 24)
+                e.Graphics.DrawImage(Image.FromFile(skinpath + "/arrow_press.png"), 359, 463, 24, 24)
         End Select
 
         ' Case k draws entries 1 through k+1, 35 px apart starting at y 105. For example, Count 3
@@ -436,116 +437,116 @@ Public Class Form1
     ''' and MouseClick.
     ''' </summary>
     Protected Sub DoPaintProg1(ByVal e As PaintEventArgs)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\progbackground.png"), 5, 102, 238, 36)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/progbackground.png"), 5, 102, 238, 36)
     End Sub
     Protected Sub DoPaintProg2(ByVal e As PaintEventArgs)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\progbackground.png"), 5, 136, 238, 36)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/progbackground.png"), 5, 136, 238, 36)
     End Sub
     Protected Sub DoPaintProg3(ByVal e As PaintEventArgs)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\progbackground.png"), 5, 170, 238, 36)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/progbackground.png"), 5, 170, 238, 36)
     End Sub
     Protected Sub DoPaintProg4(ByVal e As PaintEventArgs)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\progbackground.png"), 5, 206, 238, 36)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/progbackground.png"), 5, 206, 238, 36)
     End Sub
     Protected Sub DoPaintProg5(ByVal e As PaintEventArgs)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\progbackground.png"), 5, 242, 238, 36)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/progbackground.png"), 5, 242, 238, 36)
     End Sub
     Protected Sub DoPaintProg6(ByVal e As PaintEventArgs)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\progbackground.png"), 5, 278, 238, 36)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/progbackground.png"), 5, 278, 238, 36)
     End Sub
     Protected Sub DoPaintProg7(ByVal e As PaintEventArgs)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\progbackground.png"), 5, 312, 238, 36)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/progbackground.png"), 5, 312, 238, 36)
     End Sub
     Protected Sub DoPaintProg8(ByVal e As PaintEventArgs)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\progbackground.png"), 5, 348, 238, 36)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/progbackground.png"), 5, 348, 238, 36)
     End Sub
     ''' <summary>
     ''' Each right-column highlight is 30 px tall at x 252. It also replaces the top-right picture
     ''' with that item's icon.
     ''' </summary>
     Protected Sub DoPaintUserName(ByVal e As PaintEventArgs)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\proghover.png"), 252, 92, 126, 30)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\userfolder.png"), 295, 5, 64, 64)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/proghover.png"), 252, 92, 126, 30)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/userfolder.png"), 295, 5, 64, 64)
     End Sub
     Protected Sub DoPaintDocuments(ByVal e As PaintEventArgs)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\proghover.png"), 252, 122, 126, 30)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/proghover.png"), 252, 122, 126, 30)
 
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\my_documents.png"), 295, 5, 60, 60)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/my_documents.png"), 295, 5, 60, 60)
     End Sub
     Protected Sub DoPaintPictures(ByVal e As PaintEventArgs)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\proghover.png"), 252, 152, 126, 30)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\my_pictures.png"), 295, 5, 60, 60)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/proghover.png"), 252, 152, 126, 30)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/my_pictures.png"), 295, 5, 60, 60)
     End Sub
     Protected Sub DoPaintMusic(ByVal e As PaintEventArgs)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\proghover.png"), 252, 182, 126, 30)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\my_music.png"), 295, 5, 60, 60)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/proghover.png"), 252, 182, 126, 30)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/my_music.png"), 295, 5, 60, 60)
     End Sub
     Protected Sub DoPaintGames(ByVal e As PaintEventArgs)
 
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\proghover.png"), 252, 212, 126, 30)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/proghover.png"), 252, 212, 126, 30)
 
         If Not My.Computer.FileSystem.FileExists(appdata + "\videos.inf") Then
-            e.Graphics.DrawImage(Image.FromFile(skinpath + "\games.png"), 290, 5, 60, 60)
+            e.Graphics.DrawImage(Image.FromFile(skinpath + "/games.png"), 290, 5, 60, 60)
         Else
-            e.Graphics.DrawImage(Image.FromFile(skinpath + "\my_videos.png"), 290, 5, 60, 60)
+            e.Graphics.DrawImage(Image.FromFile(skinpath + "/my_videos.png"), 290, 5, 60, 60)
         End If
     End Sub
     Protected Sub DoPaintComputer(ByVal e As PaintEventArgs)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\proghover.png"), 252, 262, 126, 30)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\my_computer.png"), 290, 5, 60, 60)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/proghover.png"), 252, 262, 126, 30)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/my_computer.png"), 290, 5, 60, 60)
     End Sub
     Protected Sub DoPaintNetwork(ByVal e As PaintEventArgs)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\proghover.png"), 252, 292, 126, 30)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\network.png"), 290, 5, 60, 60)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/proghover.png"), 252, 292, 126, 30)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/network.png"), 290, 5, 60, 60)
     End Sub
     Protected Sub DoPaintCtrlPanel(ByVal e As PaintEventArgs)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\proghover.png"), 252, 332, 126, 30)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\controlpanel.png"), 290, 5, 60, 60)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/proghover.png"), 252, 332, 126, 30)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/controlpanel.png"), 290, 5, 60, 60)
     End Sub
     Protected Sub DoPaintPrinter(ByVal e As PaintEventArgs)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\proghover.png"), 252, 362, 126, 30)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\printers.png"), 290, 5, 60, 60)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/proghover.png"), 252, 362, 126, 30)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/printers.png"), 290, 5, 60, 60)
     End Sub
     Protected Sub DoPaintHelp(ByVal e As PaintEventArgs)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\proghover.png"), 252, 392, 126, 30)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\help.png"), 290, 5, 60, 60)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/proghover.png"), 252, 392, 126, 30)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/help.png"), 290, 5, 60, 60)
     End Sub
     Protected Sub DoPaintRun(ByVal e As PaintEventArgs)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\proghover.png"), 252, 422, 126, 30)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\run.png"), 290, 5, 60, 60)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/proghover.png"), 252, 422, 126, 30)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/run.png"), 290, 5, 60, 60)
     End Sub
     Protected Sub DoPaintAllProg(ByVal e As PaintEventArgs)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\allprog_arrow.png"), 10, 434, 16, 16)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/allprog_arrow.png"), 10, 434, 16, 16)
         e.Graphics.DrawString(starter.lang.GetValue(16), apFont, Brushes.Black, 25, 434)
     End Sub
     Protected Sub DoPaintBack(ByVal e As PaintEventArgs)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\back_arrow.png"), 10, 434, 16, 16)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/back_arrow.png"), 10, 434, 16, 16)
         e.Graphics.DrawString(starter.lang.GetValue(17), apFont, Brushes.Black, 25, 434)
     End Sub
     Protected Sub DoPaintSearchTheWeb(ByVal e As PaintEventArgs)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\searchicon.png"), 10, 434, 16, 16)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/searchicon.png"), 10, 434, 16, 16)
         e.Graphics.DrawString(starter.lang.GetValue(21), apFont, Brushes.Black, 25, 434)
     End Sub
     Protected Sub DoPaintAllProgHover(ByVal e As PaintEventArgs)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\progbackground.png"), 5, 430, 238, 25)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/progbackground.png"), 5, 430, 238, 25)
     End Sub
     Protected Sub DoPaintInternet(ByVal e As PaintEventArgs)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\progbackground.png"), 5, 33, 240, 34)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/progbackground.png"), 5, 33, 240, 34)
     End Sub
     Protected Sub DoPaintMail(ByVal e As PaintEventArgs)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\progbackground.png"), 5, 68, 238, 34)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/progbackground.png"), 5, 68, 238, 34)
     End Sub
     Protected Sub DoPaintSearchStart(ByVal e As PaintEventArgs)
     End Sub
     Protected Sub DoPaintSearchStop(ByVal e As PaintEventArgs)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\stopsearch_def.png"), 227, 464, 20, 22)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/stopsearch_def.png"), 227, 464, 20, 22)
     End Sub
     Protected Sub DoPaintSearchHover(ByVal e As PaintEventArgs)
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\stopsearch_hover.png"), 227, 464, 20, 22)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/stopsearch_hover.png"), 227, 464, 20, 22)
     End Sub
     Protected Sub DoPaintProgs(ByVal e As PaintEventArgs)
 
-        e.Graphics.DrawImage(Image.FromFile(skinpath + "\stopsearch_hover.png"), 227, 464, 20, 22)
+        e.Graphics.DrawImage(Image.FromFile(skinpath + "/stopsearch_hover.png"), 227, 464, 20, 22)
 
     End Sub
     Public Function CreateAlphaImage(ByVal fromimage As Image)
