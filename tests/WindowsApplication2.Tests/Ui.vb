@@ -91,8 +91,8 @@ Public Module Ui
         Return target.GetType().GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(target)
     End Function
 
-    Public Sub Click(ByVal target As Control, ByVal x As Integer, ByVal y As Integer, Optional ByVal button As MouseButtons = MouseButtons.Left)
-        Invoke(target, "OnMouseClick", New MouseEventArgs(button, 1, x, y, 0))
+    Public Sub Click(ByVal target As Control, ByVal x As Integer, ByVal y As Integer)
+        Invoke(target, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
     End Sub
 
     Public Sub MoveTo(ByVal target As Control, ByVal x As Integer, ByVal y As Integer)
