@@ -712,8 +712,8 @@ Public Class Form1
         ' EnumerateDirs and EnumerateFs append FullPath to AllProgPath. For example, "...\All
         ' Programs\Accessories" becomes "Accessories".
         For Each nde As TreeNode In TreeView1.Nodes
-            If nde.Text.Contains(AllProgPath) Then
-                nde.Text = Replace(nde.Text, AllProgPath + "\", "")
+            If nde.Text.Contains(AllProgPath.Replace("\", Path.DirectorySeparatorChar)) Then
+                nde.Text = Replace(nde.Text, AllProgPath.Replace("\", Path.DirectorySeparatorChar) + Path.DirectorySeparatorChar, "")
             End If
         Next
         TextBox1.Font = searchfont

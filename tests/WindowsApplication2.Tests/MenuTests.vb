@@ -18,8 +18,11 @@ Public Class MenuTests
     Public Sub MenuLoadsTheTreeAndSearchBoxAndPaintsTheSkin()
         Run(Sub()
                 Dim menu As Form1 = OpenMenu()
-                Assert.Equal({"Accessories", "Browser", "Editor", "Games"}, menu.TreeView1.Nodes.Cast(Of TreeNode)().Select(Function(n) Path.GetFileName(n.Text)).OrderBy(Function(t) t))
+                Assert.Equal({"Accessories", "Browser", "Editor", "Games"}, menu.TreeView1.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).OrderBy(Function(t) t))
                 Assert.Equal("Start Search", menu.TextBox1.Text)
+                ' Not scaled: the search box lies in the painted strip.
+                Assert.Equal(New Size(386, 488), menu.Size)
+                Assert.Equal(New Point(7, 465), menu.TextBox1.Location)
                 Assert.Equal(Color.White.ToArgb(), menu.TreeView1.BackColor.ToArgb())
                 Assert.Equal(menu.Size, menu.PictureBox1.Image.Size)
                 Dim picture As Bitmap = Paint(menu)
@@ -134,10 +137,7 @@ Public Class MenuTests
                 Dim menu As Form1 = OpenMenu()
                 Click(menu, 100, 440)
                 Assert.True(menu.TreeView1.Visible)
-                ' Under Mono the top-level texts keep the "/" path that Form1_Load's "\" prefix strip
-                ' misses; the folder gets the text it has on Windows, so that it reads its folder.
-                Dim folder As TreeNode = menu.TreeView1.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text.EndsWith("Accessories"))
-                folder.Text = "Accessories"
+                Dim folder As TreeNode = menu.TreeView1.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "Accessories")
                 folder.Expand()
                 Dim calculator As TreeNode = folder.Nodes.Cast(Of TreeNode)().Single()
                 Assert.Equal("Calculator", calculator.Text)
@@ -146,11 +146,12 @@ Public Class MenuTests
                 Assert.Equal("Calculator " + vbLf, Launched())
                 Assert.False(folder.IsExpanded)
                 Assert.False(menu.IsDisposed)
+                Assert.Null(menu.GetChildAtPoint(New Point(100, 440)))
                 Click(menu, 100, 440)
                 Assert.False(menu.TreeView1.Visible)
                 Assert.Equal(0, menu.allprogboolean)
                 Click(menu, 100, 440)
-                Dim editor As TreeNode = menu.TreeView1.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text.EndsWith("Editor"))
+                Dim editor As TreeNode = menu.TreeView1.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "Editor")
                 Invoke(menu.TreeView1, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(editor, MouseButtons.Left, 1, editor.Bounds.X + 5, editor.Bounds.Y + 5))
                 Assert.True(menu.IsDisposed)
                 Assert.Equal("Editor " + vbLf, Launched())
