@@ -134,16 +134,17 @@ Public Class starter
             For i = 1 To proglist.Count() - 1
                 Dim progline As String = CType(proglist(i), String)
                 ' InStr is 1-based. For "Notepad<>C:\x" it returns 8, so the name is Substring(0,
-                ' 7) = "Notepad" and the path is Substring(9) = "C:\x". A line without "<>" gives
-                ' 0 and Substring throws.
+                ' 7) = "Notepad" and the path is Substring(9) = "C:\x". A line without "<>", such
+                ' as a blank one, gives 0 and is skipped.
                 progsplit = InStr(progline, "<>")
+                If progsplit = 0 Then Continue For
                 progname = progline.Substring(0, progsplit - 1)
                 pinnedprogs.Add(progname)
                 progpaths.Add(progline.Substring(progsplit + 1))
             Next i
         End If
-        ' Matches the number of lines the loop reads; it is -1 when progs.ini is absent.
-        progcount = proglist.Count() - 1
+        ' Matches the number of programs the loop reads, as Dialog1 and addprog keep it.
+        progcount = pinnedprogs.Count
         gmh.InstallHook(True)
         gkh.InstallHook(True)
         If My.Computer.FileSystem.FileExists(Form1.appdata & "\keycombo.inf") Then

@@ -94,10 +94,15 @@ Public Class StarterTests
                     ' Only CR ends a line: with CRLF the next name starts with the line feed.
                     File.WriteAllText(DataFile("progs.ini"), "A<>/x/a.exe" + vbCrLf + "B<>/y/b.exe" + vbCrLf)
                     Assert.Equal({"A", vbLf + "B"}, LoadedStarter().pinnedprogs.Cast(Of String)())
+                    ' A line without "<>", such as a blank one, is skipped and not counted.
+                    File.WriteAllText(DataFile("progs.ini"), "A<>/x/a.exe" + vbCr + vbCr + "B<>/y/b.exe" + vbCr)
+                    s = LoadedStarter()
+                    Assert.Equal({"/x/a.exe", "/y/b.exe"}, s.progpaths.Cast(Of String)())
+                    Assert.Equal(2, s.progcount)
                     File.Delete(DataFile("progs.ini"))
                     s = LoadedStarter()
                     Assert.Equal(0, s.pinnedprogs.Count)
-                    Assert.Equal(-1, s.progcount)
+                    Assert.Equal(0, s.progcount)
                 Finally
                     File.WriteAllText(DataFile("progs.ini"), saved)
                 End Try
