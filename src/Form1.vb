@@ -1308,7 +1308,7 @@ Public Class Form1
         Dim counter As Integer = 0
         ' The query is wrapped in a "*...*" pattern, so a typed * or ? acts as a wildcard. At most
         ' ten program results are kept: the loop exits after the item added when counter is 9.
-        For Each foundfile In My.Computer.FileSystem.GetFiles(AllProgPath, FileIO.SearchOption.SearchAllSubDirectories, "*" + TextBox1.Text + "*")
+        For Each foundfile In FindFiles(AllProgPath, "*" + TextBox1.Text + "*")
 
             Label1.Text = starter.lang.GetValue(73)
             Label1.TextAlign = ContentAlignment.TopLeft
@@ -1331,9 +1331,9 @@ Public Class Form1
 
         counter = 0
         ImageList2.Images.Clear()
-        ' GetFiles builds the complete recursive listing of Documents before the loop starts, on
-        ' the UI thread. At most eight results are kept (counter 0 to 7).
-        For Each foundfile In My.Computer.FileSystem.GetFiles(My.Computer.FileSystem.SpecialDirectories.MyDocuments, FileIO.SearchOption.SearchAllSubDirectories, "*" + TextBox1.Text + "*")
+        ' FindFiles reads Documents one folder at a time as the loop asks, on the UI thread. At
+        ' most eight results are kept (counter 0 to 7).
+        For Each foundfile In FindFiles(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "*" + TextBox1.Text + "*")
             Label2.Visible = True
             Label2.Text = starter.lang.GetValue(72)
             Dim lvi_file As New ListViewItem
@@ -1357,6 +1357,28 @@ Public Class Form1
             Label2.Text = starter.lang.GetValue(75)
         End If
     End Sub
+    ''' <summary>
+    ''' The files in folder and all its subfolders whose names match pattern, the folder's own
+    ''' first. A folder that cannot be listed, or a pattern that cannot be used, such as one with a
+    ''' "\", gives no files there instead of an error.
+    ''' </summary>
+    Private Iterator Function FindFiles(ByVal folder As String, ByVal pattern As String) As IEnumerable(Of String)
+        Dim files, subfolders As ObjectModel.ReadOnlyCollection(Of String)
+        Try
+            files = My.Computer.FileSystem.GetFiles(folder, FileIO.SearchOption.SearchTopLevelOnly, pattern)
+            subfolders = My.Computer.FileSystem.GetDirectories(folder)
+        Catch ex As Exception
+            Return
+        End Try
+        For Each found In files
+            Yield found
+        Next
+        For Each subfolder In subfolders
+            For Each found In FindFiles(subfolder, pattern)
+                Yield found
+            Next
+        Next
+    End Function
     ''' <summary>
     ''' HoverSelection selects the item under the pointer, so a click launches the hovered result.
     ''' </summary>

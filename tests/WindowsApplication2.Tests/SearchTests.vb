@@ -68,6 +68,11 @@ Public Class SearchTests
                     Assert.Equal("No documents found", menu.Label2.Text)
                     Assert.True(menu.Label2.Visible)
                     Assert.Empty(Results(menu.searchresult_progs))
+                    ' A "\" can be in no file name: no results, and no error from the tick.
+                    menu.TextBox1.Text = "a\b"
+                    Invoke(menu, "searchtimer_Tick", Nothing, EventArgs.Empty)
+                    Assert.Equal("No programs found", menu.Label1.Text)
+                    Assert.True(menu.Label2.Visible)
                     menu.Close()
                 End Sub)
         Finally
