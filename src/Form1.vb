@@ -938,28 +938,28 @@ Public Class Form1
 
     End Sub
     Private Sub Form1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
-        If 255 < e.X And 398 > e.X And 85 < e.Y And e.Y < 115 Then
+        If 255 < e.X And 398 > e.X And 92 < e.Y And e.Y < 122 Then
             username_mo = True
         Else
             username_mo = False
 
         End If
-        If 255 < e.X And 398 > e.X And 115 < e.Y And e.Y < 145 Then
+        If 255 < e.X And 398 > e.X And 122 < e.Y And e.Y < 152 Then
             docs_mo = True
         Else
             docs_mo = False
         End If
-        If 255 < e.X And 398 > e.X And 145 < e.Y And e.Y < 175 Then
+        If 255 < e.X And 398 > e.X And 152 < e.Y And e.Y < 182 Then
             pic_mo = True
         Else
             pic_mo = False
         End If
-        If 255 < e.X And 398 > e.X And 175 < e.Y And e.Y < 205 Then
+        If 255 < e.X And 398 > e.X And 182 < e.Y And e.Y < 212 Then
             music_mo = True
         Else
             music_mo = False
         End If
-        If 255 < e.X And 398 > e.X And 205 < e.Y And e.Y < 235 Then
+        If 255 < e.X And 398 > e.X And 212 < e.Y And e.Y < 242 Then
             games_mo = True
         Else
             games_mo = False

@@ -42,6 +42,11 @@ Public Class MenuTests
                 menu = OpenMenu()
                 MoveTo(menu, 100, 50)
                 Assert.Equal(Highlight.ToArgb(), Paint(menu).GetPixel(200, 40).ToArgb())
+                ' The right column lights the band that a click there opens: y 118 is the user's.
+                MoveTo(menu, 370, 118)
+                Dim picture As Bitmap = Paint(menu)
+                Assert.Equal(Highlight.ToArgb(), picture.GetPixel(370, 95).ToArgb())
+                Assert.NotEqual(Highlight.ToArgb(), picture.GetPixel(370, 125).ToArgb())
                 MoveTo(menu, 100, 440)
             End Sub)
         Wait(2500)
