@@ -168,7 +168,7 @@ Public Class Form1
         ' If gamepath.ini exists, its whole text is the games path and the registry is not read.
         If Not My.Computer.FileSystem.FileExists(appdata + "\gamepath.ini") Then
             Dim reg As RegistryKey
-            reg = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion", True)
+            reg = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion")
             Dim gamesname As String = reg.GetValue("SM_GamesName")
             Dim gamespath As String
             gamespath = My.Computer.FileSystem.SpecialDirectories.AllUsersApplicationData
