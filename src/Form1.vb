@@ -572,6 +572,7 @@ Public Class Form1
         DefaultBrowserKey = Registry.ClassesRoot.OpenSubKey(keyPath)
 
         Dim DefaultBrowserPath As String = DefaultBrowserKey.GetValue(Nothing)
+        DefaultBrowserKey.Close()
         ' May start with a quote.
         Dim myMatch As Match
         ' The match starts at the first character that is not a quote and runs greedily to the
@@ -588,6 +589,7 @@ Public Class Form1
         Dim DefaultMailerKey As RegistryKey
         DefaultMailerKey = Registry.ClassesRoot.OpenSubKey(keyPath2)
         Dim DefaultMailerPath As String = DefaultMailerKey.GetValue(Nothing)
+        DefaultMailerKey.Close()
         ' May start with a quote.
         Dim myMatch As Match
         ' Same extraction as for the browser. The mailto command is expected to contain ".exe".
