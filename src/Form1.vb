@@ -635,7 +635,7 @@ Public Class Form1
                     TreeNode.ImageIndex = ImageList1.Images.Count - 1
                     TreeNode.SelectedImageIndex = ImageList1.Images.Count - 1
                     TreeNode.Tag = oFileInfo.FullName
-                    TreeNode.SelectedImageIndex = 0
+                    TreeNode.SelectedImageIndex = TreeNode.ImageIndex
                     oParent.Nodes.Add(TreeNode)
                     TreeNode.Nodes.Add("")
                 End If
