@@ -820,19 +820,19 @@ Public Class Form1
                         FlowLayoutPanel1.Visible = False
                         allprogboolean = 0
                         ' searchengine.ini holds a search address template in which every "TEST"
-                        ' is replaced by the query as typed. If the file is empty, the built-in
-                        ' engine is used instead.
+                        ' is replaced by the query, escaped for an address. If the file is empty,
+                        ' the built-in engine is used instead.
                         If Not My.Computer.FileSystem.FileExists(appdata + "\searchengine.ini") Then
-                            Diagnostics.Process.Start("http://search.live.com/results.aspx?q=" + TextBox1.Text)
+                            Diagnostics.Process.Start("http://search.live.com/results.aspx?q=" + Uri.EscapeDataString(TextBox1.Text))
                         Else
                             Dim customsearch As String
                             customsearch = My.Computer.FileSystem.ReadAllText(appdata + "\searchengine.ini")
                             If Not customsearch = Nothing Then
                                 Dim mystring As String = customsearch
-                                Dim res As String = Replace(mystring, "TEST", TextBox1.Text)
+                                Dim res As String = Replace(mystring, "TEST", Uri.EscapeDataString(TextBox1.Text))
                                 Diagnostics.Process.Start(res)
                             Else
-                                Diagnostics.Process.Start("http://search.live.com/results.aspx?q=" + TextBox1.Text)
+                                Diagnostics.Process.Start("http://search.live.com/results.aspx?q=" + Uri.EscapeDataString(TextBox1.Text))
                             End If
                             Close()
                         End If
