@@ -898,7 +898,7 @@ Public Class Form1
                 Process.Start(starter.progpaths(5))
                 Me.Close()
             End If
-            If 10 < e.X And 250 > e.X And 276 < e.Y And e.Y < 312 And starter.progcount >= 6 Then
+            If 10 < e.X And 250 > e.X And 278 < e.Y And e.Y < 312 And starter.progcount >= 6 Then
                 Process.Start(starter.progpaths(6))
                 Me.Close()
             End If
@@ -1091,7 +1091,7 @@ Public Class Form1
         Else
             prog5hover = False
         End If
-        If 10 < e.X And 250 > e.X And 276 < e.Y And e.Y < 312 Then
+        If 10 < e.X And 250 > e.X And 278 < e.Y And e.Y < 312 Then
             prog6hover = True
         Else
             prog6hover = False
