@@ -1038,7 +1038,7 @@ Public Class Form1
                 tooltip.Show(starter.lang.GetValue(10), Me, e.Location.X + 15, e.Location.Y)
                 ShowToolTip = True
             End If
-        Else
+        ElseIf sh = 1 Then
             sh = 0
             ShowToolTip = False
             tooltip.Hide(Me)
@@ -1049,7 +1049,7 @@ Public Class Form1
                 tooltip.Show(starter.lang.GetValue(11), Me, e.Location.X + 15, e.Location.Y)
                 ShowToolTip = True
             End If
-        Else
+        ElseIf lock = 1 Then
             lock = 0
             ShowToolTip = False
             tooltip.Hide(Me)
