@@ -346,8 +346,8 @@ Public Class Form1
         End Select
 
         ' Case k draws entries 1 through k+1, 35 px apart starting at y 105. For example, Count 3
-        ' gives Case 2, with rows at 105, 140 and 175. A value outside 0..7 matches no Case, and
-        ' then no pinned program is drawn.
+        ' gives Case 2, with rows at 105, 140 and 175. From eight programs up the first eight are
+        ' drawn, the rows the menu has; with none, no Case matches.
         Select Case starter.pinnedprogs.Count - 1
             Case 0
                 e.Graphics.DrawImage(Icon.ExtractAssociatedIcon(starter.progpaths(1)).ToBitmap, 10, 105, 32, 32)
@@ -412,7 +412,7 @@ Public Class Form1
                 e.Graphics.DrawString(starter.pinnedprogs(6), apFont, Brushes.Black, 44, 275)
                 e.Graphics.DrawImage(Icon.ExtractAssociatedIcon(starter.progpaths(7)).ToBitmap, 10, 315, 32, 32)
                 e.Graphics.DrawString(starter.pinnedprogs(7), apFont, Brushes.Black, 44, 307)
-            Case 7
+            Case Is >= 7
                 e.Graphics.DrawImage(Icon.ExtractAssociatedIcon(starter.progpaths(1)).ToBitmap, 10, 105, 32, 32)
                 e.Graphics.DrawString(starter.pinnedprogs(1), apFont, Brushes.Black, 44, 112)
                 e.Graphics.DrawImage(Icon.ExtractAssociatedIcon(starter.progpaths(2)).ToBitmap, 10, 140, 32, 32)

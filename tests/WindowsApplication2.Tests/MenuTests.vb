@@ -133,6 +133,22 @@ Public Class MenuTests
                 Click(menu, 100, 150)
                 Assert.True(menu.IsDisposed)
                 Assert.Equal("Calculator " + vbLf, Launched())
+                ' Past eight pinned programs, the first eight are still drawn.
+                Dim s As starter = Forms.starter
+                For i = 3 To 9
+                    s.pinnedprogs.Add("P" & i)
+                    s.progpaths.Add(Programs + "/Editor.sh")
+                Next
+                Try
+                    menu = OpenMenu()
+                    Assert.True(Pixels(Paint(menu), New Rectangle(44, 342, 150, 16), Color.Black) > 0)
+                    menu.Close()
+                Finally
+                    For i = 3 To 9
+                        s.pinnedprogs.Remove(3)
+                        s.progpaths.Remove(3)
+                    Next
+                End Try
             End Sub)
     End Sub
 
