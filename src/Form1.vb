@@ -1056,8 +1056,8 @@ Public Class Form1
         End If
         If 359 < e.X And 389 > e.X And 463 < e.Y And e.Y < 487 Then
             ' The timer starts only when the pointer enters the arrow, so moving inside the arrow
-            ' does not restart it. After 2000 ms Timer2_Tick opens the shutdown menu. Leaving the
-            ' arrow stops the timer.
+            ' does not restart it. After 2000 ms shmenu_timer_Tick opens the shutdown menu. Leaving
+            ' the arrow stops the timer.
             If Not arrow = 1 Then
                 shmenu_timer.Start()
             End If
@@ -1121,7 +1121,7 @@ Public Class Form1
     ''' <summary>
     ''' A node whose ImageIndex is 1 is neither expanded nor read.
     ''' </summary>
-    Private Sub TreeView1_BeforeExpand1(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles TreeView1.BeforeExpand
+    Private Sub TreeView1_BeforeExpand(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles TreeView1.BeforeExpand
         If e.Node.ImageIndex = 1 Then
             Exit Sub
         End If
@@ -1533,7 +1533,7 @@ Public Class Form1
     ''' One-shot: the timer stops after the first tick, so the menu opens once per hover of the
     ''' arrow.
     ''' </summary>
-    Private Sub Timer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles shmenu_timer.Tick
+    Private Sub shmenu_timer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles shmenu_timer.Tick
         shutdown_menu.Show(Me, 382, 487)
         shmenu_timer.Stop()
     End Sub

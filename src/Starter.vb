@@ -175,7 +175,7 @@ Public Class starter
         End If
     End Sub
 
-    Private Sub gkh_WinKeyPressed(sender As Object, e As WindowsHookLib.LLKeyEventArgs) Handles gkh.KeyDown
+    Private Sub gkh_KeyDown(sender As Object, e As WindowsHookLib.LLKeyEventArgs) Handles gkh.KeyDown
         If e.Control = True And e.Shift = True And e.KeyCode = Keys.A Then
             e.Handled = True
             If visibility = False Then

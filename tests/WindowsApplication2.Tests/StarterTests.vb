@@ -34,13 +34,13 @@ Public Class StarterTests
         Run(Sub()
                 Dim s As starter = Forms.starter
                 Dim hotKey As New LLKeyEventArgs With {.Control = True, .Shift = True, .KeyCode = Keys.A}
-                Invoke(s, "gkh_WinKeyPressed", s.gkh, hotKey)
+                Invoke(s, "gkh_KeyDown", s.gkh, hotKey)
                 Dim menu As Form1 = Field(s, "f")
                 Assert.True(menu.Visible)
                 Assert.True(hotKey.Handled)
-                Invoke(s, "gkh_WinKeyPressed", s.gkh, New LLKeyEventArgs With {.Control = True, .KeyCode = Keys.A})
+                Invoke(s, "gkh_KeyDown", s.gkh, New LLKeyEventArgs With {.Control = True, .KeyCode = Keys.A})
                 Assert.True(menu.Visible)
-                Invoke(s, "gkh_WinKeyPressed", s.gkh, hotKey)
+                Invoke(s, "gkh_KeyDown", s.gkh, hotKey)
                 Assert.True(menu.IsDisposed)
                 Assert.False(s.visibility)
             End Sub)
