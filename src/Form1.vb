@@ -26,7 +26,7 @@ Public Class Form1
     Dim apFont As Font = New Font("Segoe UI", 9, FontStyle.Bold, GraphicsUnit.Point)
     Dim searchfont As Font = New Font("Segoe UI", 9, FontStyle.Italic, GraphicsUnit.Point)
     '============================== Mouse ========================
-    Public allprogboolean As Integer = 0
+    Public allprogstate As Integer = 0
     ''' <summary>
     ''' Top-level tree nodes must carry text relative to this folder, because child folders are
     ''' found on disk as AllProgPath + "\" + node.FullPath.
@@ -237,17 +237,17 @@ Public Class Form1
         If allprog = True Then
             DoPaintAllProgHover(e)
         End If
-        ' allprogboolean: 0 means the tree is closed and the strip reads All Programs. 1 means the
+        ' allprogstate: 0 means the tree is closed and the strip reads All Programs. 1 means the
         ' tree or a mini app is open and the strip reads Back. 2 means search results are showing
         ' and the strip offers a web search. The Select Case on the strip in MouseClick moves
         ' between these states.
-        If allprogboolean = 0 Then
+        If allprogstate = 0 Then
             DoPaintAllProg(e)
         End If
-        If allprogboolean = 1 Then
+        If allprogstate = 1 Then
             DoPaintBack(e)
         End If
-        If allprogboolean = 2 Then
+        If allprogstate = 2 Then
             DoPaintSearchTheWeb(e)
         End If
         If nethover = True Then
@@ -584,10 +584,10 @@ Public Class Form1
         Return myMatch.Captures(0).Value
     End Function
     Public Function GetDefaultMailerPath() As String
-        Const keyPath2 As String = "mailto\shell\open\command"
+        Const keyPath As String = "mailto\shell\open\command"
         ' Find the path of the default mail client
         Dim DefaultMailerKey As RegistryKey
-        DefaultMailerKey = Registry.ClassesRoot.OpenSubKey(keyPath2)
+        DefaultMailerKey = Registry.ClassesRoot.OpenSubKey(keyPath)
         Dim DefaultMailerPath As String = DefaultMailerKey.GetValue(Nothing)
         DefaultMailerKey.Close()
         ' May start with a quote.
@@ -682,7 +682,7 @@ Public Class Form1
         loc.X = 0
         loc.Y = My.Computer.Screen.WorkingArea.Bottom - Me.Height
         Me.Location = loc
-        allprogboolean = 0
+        allprogstate = 0
         starter.visibility = True
         '=========================================================== All Progs ===============================
         For Each found In My.Computer.FileSystem.GetFiles(AllProgPath)
@@ -808,17 +808,17 @@ Public Class Form1
                 ' Stops the hover timer so it cannot reopen the tree that this click is about to
                 ' close.
                 allprogtimer.Stop()
-                Select Case allprogboolean
+                Select Case allprogstate
                     Case 0
                         TreeView1.Visible = True
-                        allprogboolean = 1
+                        allprogstate = 1
                     Case 1
                         TreeView1.Visible = False
-                        allprogboolean = 0
+                        allprogstate = 0
                         WebBrowser1.Visible = False
                     Case 2
                         FlowLayoutPanel1.Visible = False
-                        allprogboolean = 0
+                        allprogstate = 0
                         ' searchengine.ini holds a search address template in which every "TEST"
                         ' is replaced by the query, escaped for an address. If the file is empty,
                         ' the built-in engine is used instead.
@@ -857,7 +857,7 @@ Public Class Form1
                 TextBox1.Text = starter.lang.GetValue(19)
                 TextBox1.Select(0, 0)
                 FlowLayoutPanel1.Visible = False
-                allprogboolean = 0
+                allprogstate = 0
             End If
             If 252 < e.X And 306 > e.X And 463 < e.Y And e.Y < 487 Then
                 ' shutdown -s shuts down and -t 00 removes the delay. Style 0 hides the console
@@ -1001,7 +1001,7 @@ Public Class Form1
         ' the timer) or the strip is clicked.
         If 10 < e.X And 250 > e.X And 430 < e.Y And e.Y < 452 Then
             allprog = True
-            If allprogboolean = 0 Then
+            If allprogstate = 0 Then
                 allprogtimer.Start()
                 If ShowToolTip = False Then
                     tooltip.Show(starter.lang.GetValue(18), Me, e.Location.X, e.Location.Y + 20)
@@ -1219,7 +1219,7 @@ Public Class Form1
                 End Try
             Else
                 ' State 1 makes the strip read Back; clicking it then hides WebBrowser1.
-                allprogboolean = 1
+                allprogstate = 1
                 Me.refresh()
                 search_in_progress = False
                 search = True
@@ -1267,7 +1267,7 @@ Public Class Form1
         End If
         If TextBox1.Text.Length > 0 And search_in_progress = True Then
             search = False
-            allprogboolean = 2
+            allprogstate = 2
             Me.refresh()
 
             FlowLayoutPanel1.Visible = True
@@ -1296,7 +1296,7 @@ Public Class Form1
             TextBox1.Text = starter.lang.GetValue(19)
             TextBox1.Select(0, 0)
             FlowLayoutPanel1.Visible = False
-            allprogboolean = 0
+            allprogstate = 0
 
         End If
 
@@ -1548,7 +1548,7 @@ Public Class Form1
     ''' </summary>
     Private Sub allprogtimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles allprogtimer.Tick
         TreeView1.Visible = True
-        allprogboolean = 1
+        allprogstate = 1
         allprogtimer.Stop()
     End Sub
 End Class

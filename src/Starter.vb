@@ -6,7 +6,7 @@ Public Class starter
     Public WithEvents gmh As New LLMouseHook
     Public WithEvents gkh As New LLKeyboardHook
     Dim tWnd As IntPtr = 0, bWnd As IntPtr = 0, menuform As New Form1
-    Public langid As String, lang() As String, miniapp_errormsg As String, miniapp_name As String, visibility As Boolean = False
+    Public langtext As String, lang() As String, miniapp_errormsg As String, miniapp_name As String, visibility As Boolean = False
     Public proglist As New Collection, progpaths As New Collection, pinnedprogs As New Collection, txtcolor As Integer, progcount As Integer
     ''' <summary>
     ''' Removes the version folder from the per-version data path, so settings are shared across
@@ -74,10 +74,10 @@ Public Class starter
         Else
             lng = My.Application.Info.DirectoryPath & "\langs\english.lng"
         End If
-        langid = My.Computer.FileSystem.ReadAllText(lng, System.Text.Encoding.UTF8)
+        langtext = My.Computer.FileSystem.ReadAllText(lng, System.Text.Encoding.UTF8)
         ' Strings are looked up by line position, so the language file must use CRLF and hold at
         ' least 78 lines; otherwise the lookups below throw.
-        lang = Split(langid, vbCrLf)
+        lang = Split(langtext, vbCrLf)
         Dialog1.Text = lang(26)
         Dialog1.TabPage1.Text = lang(30)
         Dialog1.btn_addprog.Text = lang(31)

@@ -52,7 +52,7 @@ Public Class MenuTests
         Wait(2500)
         Run(Sub()
                 Assert.True(menu.TreeView1.Visible)
-                Assert.Equal(1, menu.allprogboolean)
+                Assert.Equal(1, menu.allprogstate)
                 MoveTo(menu, 370, 475)
             End Sub)
         Wait(2500)
@@ -170,7 +170,7 @@ Public Class MenuTests
                 Assert.Null(menu.GetChildAtPoint(New Point(100, 440)))
                 Click(menu, 100, 440)
                 Assert.False(menu.TreeView1.Visible)
-                Assert.Equal(0, menu.allprogboolean)
+                Assert.Equal(0, menu.allprogstate)
                 Click(menu, 100, 440)
                 Dim editor As TreeNode = menu.TreeView1.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = "Editor")
                 Invoke(menu.TreeView1, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(editor, MouseButtons.Left, 1, editor.Bounds.X + 5, editor.Bounds.Y + 5))
@@ -185,7 +185,7 @@ Public Class MenuTests
                 Dim menu As Form1 = OpenMenu()
                 Dim icons As Color() = {Color.FromArgb(&H30, &H70, &HC0), Color.FromArgb(&H30, &HA0, &H50), Color.FromArgb(&HD0, &H80, &H20)}
                 For state = 0 To 2
-                    menu.allprogboolean = state
+                    menu.allprogstate = state
                     Assert.Equal(icons(state).ToArgb(), Paint(menu).GetPixel(18, 442).ToArgb())
                 Next
                 menu.Close()
