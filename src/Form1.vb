@@ -137,14 +137,7 @@ Public Class Form1
     ''' explicitly after clearing to white.
     ''' </summary>
     Protected Overrides Sub OnPaintBackground(ByVal e As PaintEventArgs)
-        Dim BackgroundImage As Image
-        Dim pnt As Point
-        pnt = New Point
-        Dim diff As Integer = My.Computer.Screen.Bounds.Bottom - My.Computer.Screen.WorkingArea.Bottom
-        pnt.X = 0
-        BackgroundImage = PictureBox1.Image
-        pnt.Y = Me.Height - BackgroundImage.Height + diff
-        e.Graphics.DrawImage(BackgroundImage, 0, 0)
+        e.Graphics.DrawImage(PictureBox1.Image, 0, 0)
     End Sub
     ''' <summary>
     ''' Any failure loading the account picture, including a missing file, falls back to the skin's
@@ -828,8 +821,7 @@ Public Class Form1
                             Dim customsearch As String
                             customsearch = My.Computer.FileSystem.ReadAllText(appdata + "\searchengine.ini")
                             If Not customsearch = Nothing Then
-                                Dim mystring As String = customsearch
-                                Dim res As String = Replace(mystring, "TEST", Uri.EscapeDataString(TextBox1.Text))
+                                Dim res As String = Replace(customsearch, "TEST", Uri.EscapeDataString(TextBox1.Text))
                                 Diagnostics.Process.Start(res)
                             Else
                                 Diagnostics.Process.Start("http://search.live.com/results.aspx?q=" + Uri.EscapeDataString(TextBox1.Text))
@@ -1152,9 +1144,7 @@ Public Class Form1
 
     Private Sub TreeView1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TreeView1.KeyDown
         If e.KeyCode = Keys.Enter Then
-            Dim Node As New TreeNode
-            Node = New TreeNode
-            Node = TreeView1.SelectedNode
+            Dim Node As TreeNode = TreeView1.SelectedNode
             TreeView1.SelectedNode = Node
             ' A Tag of "d" marks a folder; any other Tag is a full file path started through the
             ' shell. Enter collapses the tree but leaves the menu open, whereas a mouse click on a
@@ -1167,9 +1157,7 @@ Public Class Form1
     End Sub
 
     Private Sub TreeView1_NodeMouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs) Handles TreeView1.NodeMouseClick
-        Dim Node As New TreeNode
-        Node = New TreeNode
-        Node = TreeView1.GetNodeAt(e.Location)
+        Dim Node As TreeNode = TreeView1.GetNodeAt(e.Location)
         TreeView1.SelectedNode = Node
 
         ' A left click on a file launches it and closes the menu. A left click on a folder expands
@@ -1315,7 +1303,6 @@ Public Class Form1
             Label1.Text = starter.lang.GetValue(73)
             Label1.TextAlign = ContentAlignment.TopLeft
             Dim lvi_file As New ListViewItem
-            lvi_file = New ListViewItem
             lvi_file.Text = Replace(My.Computer.FileSystem.GetFileInfo(foundfile).Name, My.Computer.FileSystem.GetFileInfo(foundfile).Extension, "")
             lvi_file.Tag = foundfile
             img_searchresult_prog.Images.Add(Icon.ExtractAssociatedIcon(foundfile))
@@ -1339,7 +1326,6 @@ Public Class Form1
             Label2.Visible = True
             Label2.Text = starter.lang.GetValue(72)
             Dim lvi_file As New ListViewItem
-            lvi_file = New ListViewItem
             lvi_file.Text = Replace(My.Computer.FileSystem.GetFileInfo(foundfile).Name, My.Computer.FileSystem.GetFileInfo(foundfile).Extension, "")
             lvi_file.Tag = foundfile
             ImageList2.Images.Add(Icon.ExtractAssociatedIcon(foundfile))

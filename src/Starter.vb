@@ -16,7 +16,6 @@ Public Class starter
 
     'Utility function that GETs ALL USERS startmenu directory.
     Public Function GetAllUsersProgs() As String
-        Dim t As String = My.Computer.FileSystem.SpecialDirectories.Programs
         Return My.Computer.FileSystem.SpecialDirectories.Programs.Replace(My.User.Name.Replace(My.Computer.Name & "\", ""), "All Users")
     End Function
 
@@ -132,7 +131,7 @@ Public Class starter
             ' Collection indexes from 1, so this reads every entry but the last. Splitting "a<>x"
             ' & vbCr & "b<>y" & vbCr gives three parts, the last empty, and two are read.
             For i = 1 To proglist.Count() - 1
-                Dim progline As String = CType(proglist(i), String)
+                Dim progline As String = proglist(i)
                 ' InStr is 1-based. For "Notepad<>C:\x" it returns 8, so the name is Substring(0,
                 ' 7) = "Notepad" and the path is Substring(9) = "C:\x". A line without "<>", such
                 ' as a blank one, gives 0 and is skipped.
