@@ -783,14 +783,14 @@ Public Class Form1
                 Me.Close()
             End If
             If 255 < e.X And 398 > e.X And 362 < e.Y And e.Y < 392 Then
-                Shell("control printers", 1, False)
+                Shell("control printers", AppWinStyle.NormalFocus, False)
                 Me.Close()
             End If
             If 255 < e.X And 398 > e.X And 392 < e.Y And e.Y < 422 Then
                 ' VB Replace compares case-sensitively by default. "\system32" is removed only
                 ' when the System folder path uses exactly that case. For example,
                 ' "C:\WINDOWS\system32" becomes "C:\WINDOWS".
-                Shell(Replace(Environment.GetFolderPath(Environment.SpecialFolder.System), "\system32", "") + "\pchealth\helpctr\binaries\helpctr.exe", 1, False)
+                Shell(Replace(Environment.GetFolderPath(Environment.SpecialFolder.System), "\system32", "") + "\pchealth\helpctr\binaries\helpctr.exe", AppWinStyle.NormalFocus, False)
                 Me.Close()
             End If
             If 255 < e.X And 398 > e.X And 422 < e.Y And e.Y < 452 Then
@@ -852,15 +852,15 @@ Public Class Form1
                 allprogstate = 0
             End If
             If 252 < e.X And 306 > e.X And 463 < e.Y And e.Y < 487 Then
-                ' shutdown -s shuts down and -t 00 removes the delay. Style 0 hides the console
-                ' window, and False means the call does not wait.
-                Shell("shutdown -s -t 00", 0, False)
+                ' shutdown -s shuts down and -t 00 removes the delay. The console window stays
+                ' hidden, and False means the call does not wait.
+                Shell("shutdown -s -t 00", AppWinStyle.Hide, False)
                 sh = 2
                 Me.Close()
             End If
             If 306 < e.X And 359 > e.X And 463 < e.Y And e.Y < 487 Then
-                ' Style 2 starts rundll32 minimized, so no window flashes before the lock.
-                Shell("rundll32.exe user32.dll, LockWorkStation", 2, False)
+                ' MinimizedFocus starts rundll32 minimized, so no window flashes before the lock.
+                Shell("rundll32.exe user32.dll, LockWorkStation", AppWinStyle.MinimizedFocus, False)
                 lock = 2
                 Me.Close()
             End If
@@ -1459,7 +1459,7 @@ Public Class Form1
         starter.Close()
     End Sub
     Private Sub LogOffToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LogOffToolStripMenuItem.Click
-        Shell("shutdown -l -t 00", 0, False)
+        Shell("shutdown -l -t 00", AppWinStyle.Hide, False)
         Me.Close()
     End Sub
     ''' <summary>
@@ -1469,15 +1469,15 @@ Public Class Form1
         shutdown_menu.Close()
     End Sub
     Private Sub RestartToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RestartToolStripMenuItem.Click
-        Shell("shutdown -r -t 00", 0, False)
+        Shell("shutdown -r -t 00", AppWinStyle.Hide, False)
         Me.Close()
     End Sub
     Private Sub LockToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LockToolStripMenuItem.Click
-        Shell("rundll32.exe user32.dll, LockWorkStation", 2, False)
+        Shell("rundll32.exe user32.dll, LockWorkStation", AppWinStyle.MinimizedFocus, False)
         Me.Close()
     End Sub
     Private Sub ShutdownToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ShutdownToolStripMenuItem.Click
-        Shell("shutdown -s -t 00", 0, False)
+        Shell("shutdown -s -t 00", AppWinStyle.Hide, False)
         Me.Close()
     End Sub
     Private Sub PropertiesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PropertiesToolStripMenuItem.Click
