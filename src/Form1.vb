@@ -293,7 +293,7 @@ Public Class Form1
         e.Graphics.DrawImage(Icon.ExtractAssociatedIcon(defaultmailerpath).ToBitmap, 10, 70, 32, 32)
         e.Graphics.DrawString("E-mail", apFont, Brushes.Black, 44, 70)
         e.Graphics.DrawString(starter.lang.GetValue(71), vseFont, Brushes.Gray, 44, 85)
-        Dim txtcolor As Color = color.FromArgb(starter.txtcolor)
+        Dim txtcolor As Color = Color.FromArgb(starter.txtcolor)
         Dim mybcolor As SolidBrush = New SolidBrush(txtcolor)
         e.Graphics.DrawString(Environment.UserName, vseFont, mybcolor, 255, 100)
         e.Graphics.DrawString(starter.lang.GetValue(0), vseFont, mybcolor, 255, 130)
@@ -657,8 +657,8 @@ Public Class Form1
             MsgBox("The colors.inf file of the skin is corrupted or missing! VSE will now exit.")
             End
         End If
-        TreeView1.BackColor = color.FromArgb(treeviewbackcolor)
-        TreeView1.ForeColor = color.FromArgb(treeviewforecolor)
+        TreeView1.BackColor = Color.FromArgb(treeviewbackcolor)
+        TreeView1.ForeColor = Color.FromArgb(treeviewforecolor)
         FlowLayoutPanel1.BackColor = Color.FromArgb(searchpanebackcolor)
         searchresult_progs.BackColor = Color.FromArgb(searchpanebackcolor)
         searchresult_docs.BackColor = Color.FromArgb(searchpanebackcolor)
@@ -829,7 +829,7 @@ Public Class Form1
                             Close()
                         End If
                 End Select
-                Me.refresh()
+                Me.Refresh()
             End If
             If 10 < e.X And 250 > e.X And 33 < e.Y And e.Y < 67 Then
                 Diagnostics.Process.Start(GetDefaultBrowserPath)
@@ -844,7 +844,7 @@ Public Class Form1
             If 227 < e.X And 245 > e.X And 465 < e.Y And e.Y < 483 Then
                 search_in_progress = False
                 search = True
-                Me.refresh()
+                Me.Refresh()
                 TextBox1.Font = searchfont
                 TextBox1.Text = starter.lang.GetValue(19)
                 TextBox1.Select(0, 0)
@@ -926,7 +926,7 @@ Public Class Form1
             sh = 0
             lock = 0
             arrow = 0
-            Me.refresh()
+            Me.Refresh()
 
         End If
 
@@ -1101,7 +1101,7 @@ Public Class Form1
         ' Re-arms the once-only clearing in MouseLeave and the child hover handlers. Each move
         ' repaints the whole form, and OnPaint reloads the skin images from disk.
         mousehovered = False
-        Me.refresh()
+        Me.Refresh()
     End Sub
     Private Sub TreeView1_BeforeCollapse(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewCancelEventArgs) Handles TreeView1.BeforeCollapse
         If e.Node.Tag = "d" Then
@@ -1208,7 +1208,7 @@ Public Class Form1
             Else
                 ' State 1 makes the strip read Back; clicking it then hides WebBrowser1.
                 allprogstate = 1
-                Me.refresh()
+                Me.Refresh()
                 search_in_progress = False
                 search = True
                 TextBox1.Font = searchfont
@@ -1232,7 +1232,7 @@ Public Class Form1
     Private Sub TextBox1_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox1.MouseHover
         If searchhover = True Then
             searchhover = False
-            Me.refresh()
+            Me.Refresh()
         End If
     End Sub
     ''' <summary>
@@ -1256,7 +1256,7 @@ Public Class Form1
         If TextBox1.Text.Length > 0 And search_in_progress = True Then
             search = False
             allprogstate = 2
-            Me.refresh()
+            Me.Refresh()
 
             FlowLayoutPanel1.Visible = True
             WebBrowser1.Visible = False
@@ -1430,7 +1430,7 @@ Public Class Form1
             run_mo = False
             allprog = False
             mousehovered = True
-            Me.refresh()
+            Me.Refresh()
 
         End If
     End Sub
@@ -1449,7 +1449,7 @@ Public Class Form1
             run_mo = False
             allprog = False
             mousehovered = True
-            Me.refresh()
+            Me.Refresh()
         End If
     End Sub
     ''' <summary>
